@@ -266,7 +266,7 @@ Public Class Form_LCR
             Case 0
                 Tbx_LCR_DCBIAS.Text = (onoffStr(dc_bias))
             Case 1
-                Tbx_LCR_DCBIAS.Text = (Convert.ToString(dc_bias_level) + "s")
+                Tbx_LCR_DCBIAS.Text = (Convert.ToString(dc_bias_level) + "V")
         End Select
     End Sub
 

@@ -1897,7 +1897,7 @@ Module Variable_lib
         If ret = True Then
             Variable.trig_delay_time = data
         Else
-            MsgBox(My.Resources.ErrSetactrigdelay)
+            MsgBox(My.Resources.ErrGetactrigdelay)
         End If
 
         Return ret
@@ -2479,7 +2479,7 @@ Module Variable_lib
             Variable.Sweep.sweep2_center = buf(0)
             Variable.Sweep.sweep2_span = buf(1)
         Else
-            MsgBox(My.Resources.ErrSetsweeppoint)
+            MsgBox(My.Resources.ErrGetsweeppoint)
         End If
 
         cmd = ":LIST:STAR:STEP?"
