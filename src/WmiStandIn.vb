@@ -1,11 +1,12 @@
 #If NOT_WINDOWS Then
 ' Stand-in for the WMI service that Form_Main.GetUseComNo reaches through GetObject("winmgmts:..."):
 ' Mono's runtime cannot bind a moniker, so this GetObject answers "winmgmts:" itself and hands every
-' other call on to Interaction.GetObject. Its ExecQuery lists the serial devices that the serial-line
+' other call on to Interaction.GetObject (with "" for an omitted path: Mono's GetObject(Nothing, class)
+' always fails, GetObject("", class) finds the running object). Its ExecQuery lists the serial devices that the serial-line
 ' script (stubs/serial-lines.sh) wrote to serial-devices.txt in the working directory, one
 ' "Name<TAB>PNPDeviceID" a line; no file means no serial device.
 Module WmiStandIn
-    Public Function GetObject(Optional PathName As String = Nothing, Optional [Class] As String = Nothing) As Object
+    Public Function GetObject(Optional PathName As String = "", Optional [Class] As String = Nothing) As Object
         If PathName IsNot Nothing AndAlso PathName.StartsWith("winmgmts:") Then
             Return New WmiService()
         End If
