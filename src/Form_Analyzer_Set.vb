@@ -294,14 +294,14 @@ Public Class Form_Analyzer_Set
                 Tbx_ANA_point3_step.Text = 0.019
                 Tbx_ANA_point4_point.Text = 0.05
             Case 3
-                Tbx_ANA_point1_start.Text = 0.05
+                Tbx_ANA_point1_start.Text = 0.0005
                 Tbx_ANA_point1_stop.Text = 0.01
                 Nbx_ANA_point1_num.Value = 50
                 Tbx_ANA_point2_center.Text = 0.00525
                 Tbx_ANA_point2_span.Text = 0.0095
-                Tbx_ANA_point3_start.Text = 0.05
-                Tbx_ANA_point3_step.Text = 0.019
-                Tbx_ANA_point4_point.Text = 0.05
+                Tbx_ANA_point3_start.Text = 0.0005
+                Tbx_ANA_point3_step.Text = 0.00019
+                Tbx_ANA_point4_point.Text = 0.0005
         End Select
 
         Select Case Cbx_ANA_Source.SelectedIndex
