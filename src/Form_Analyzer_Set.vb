@@ -366,7 +366,7 @@ Public Class Form_Analyzer_Set
                 Tbx_ANA_DELAY.Enabled = False
             Case Else
                 Tbx_ANA_DELAY.Enabled = True
-                InitDelay()
+                InitPointDelay()
         End Select
 
     End Sub
