@@ -21,7 +21,7 @@ Module Variable_lib
         Dim ans As DialogResult = MessageBox.Show(My.Resources.Reset_Question, My.Resources.Reset_Reset, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
 
         If (ans = Windows.Forms.DialogResult.Yes) Then
-            a = InterfaceLib.WriteData("*RST")
+            InterfaceLib.WriteData("*RST")
             If Variable.CheckCommandErr() Then
                 ' After a passing reset, the caches are loaded from the Init routines' constants
                 ' rather than read back. Changing a default in an Init routine therefore changes
