@@ -1,6 +1,5 @@
 Imports System.Drawing
 Imports System.Drawing.Imaging
-Imports System.Net.Sockets
 Imports System.Windows.Forms.DataVisualization.Charting
 Imports Texts = IM3570SampleApplication.My.Resources
 
@@ -179,15 +178,6 @@ Public Class AnalyzerTests
                    main.Close()
                End Sub)
     End Sub
-
-    ' A query (or commands) sent straight to the instrument stand-in as a second client.
-    Private Shared Function Ask(cmd As String) As String
-        Using c As New TcpClient("127.0.0.1", TestProgram.Instrument.Port), st = c.GetStream(), r As New IO.StreamReader(st)
-            Dim b = System.Text.Encoding.ASCII.GetBytes(cmd & vbCrLf)
-            st.Write(b, 0, b.Length)
-            Return If(cmd.EndsWith("?"), r.ReadLine(), Nothing)
-        End Using
-    End Function
 
     Private Shared Function Reactance(f As Double) As Double
         Return 2 * Math.PI * f * 0.001 - 1 / (2 * Math.PI * f * 0.000001)

@@ -1,5 +1,4 @@
 Imports System.Globalization
-Imports System.Net.Sockets
 Imports R = IM3570SampleApplication.My.Resources
 
 ' LCR mode (Form_LCR, Form_LCR_Parameter, Form_LCR_Set) opened from the main window over LAN, with
@@ -28,15 +27,6 @@ Public Class LcrModeTests
     Public Sub Dispose() Implements IDisposable.Dispose
         StopInstrument()
     End Sub
-
-    ' Sends a line to the stand-in on a link of its own and returns the reply to the query that ends it.
-    Private Shared Function Instr(line As String) As String
-        Using c As New TcpClient("127.0.0.1", TestProgram.Instrument.Port), rd As New IO.StreamReader(c.GetStream())
-            Dim b = Text.Encoding.ASCII.GetBytes(line & vbCrLf)
-            c.GetStream().Write(b, 0, b.Length)
-            Return rd.ReadLine()
-        End Using
-    End Function
 
     ' Opens LCR mode with the main window's LCR button, answers the reset prompt, runs body in the open
     ' window, leaves it by the exit menu (or the exit button) and checks the main window is back. With
@@ -82,7 +72,7 @@ Public Class LcrModeTests
 
     <Fact>
     Public Sub ResetNoReadsEveryAcAndDcSettingBack()
-        Assert.Equal("0", Instr(Changed))
+        Assert.Equal("0", Ask(Changed))
         Dim s As String = Nothing
         InLcr(DialogResult.No, Sub(f) s = Shown(f))
         Assert.Equal("Cs|Y|OFF|Rdc|2000Hz|CC|0.02A|2V|HOLD 3kΩ|ON|SLOW2|EXTERNAL|16|0.5s|1.2V|CV|2V|0.05A|HOLD 1Ω|ON|SLOW|32|0.2s|ON", s)
@@ -92,10 +82,10 @@ Public Class LcrModeTests
     ' A first session (No) takes the changed settings into the program; the second (Yes) must reset both.
     <Fact>
     Public Sub ResetYesResetsTheInstrumentAndShowsTheInitValues()
-        Assert.Equal("0", Instr(Changed))
+        Assert.Equal("0", Ask(Changed))
         Dim s As String = Nothing
         InLcr(DialogResult.Yes, Sub(f) s = Shown(f), first:=DialogResult.No)
-        Assert.Equal("1000", Instr(":FREQ?"))
+        Assert.Equal("1000", Ask(":FREQ?"))
         Assert.Equal("Z|OFF|PH|OFF|1000Hz|V|1V|OFF|AUTO|OFF|MEDIUM|EXTERNAL|1|0s|OFF|V|1V|OFF|AUTO|OFF|MEDIUM|1|0.0003s|OFF", s)
         Assert.Equal({R.Reset_Question, R.Reset_Question}, Ui.Messages)
     End Sub
@@ -173,7 +163,7 @@ Public Class LcrModeTests
                                 End Sub)
         Assert.Equal("1000Hz|1V", s)
         Assert.Equal({R.Reset_Question, R.ErrSetfreq, R.ErrSetacv}, Ui.Messages)
-        Assert.Equal("1000", Instr(":FREQ?"))
+        Assert.Equal("1000", Ask(":FREQ?"))
     End Sub
 
     ' Menu start: every control off and readings repeat; menu stop: controls back, no more readings;

@@ -16,6 +16,15 @@ Public Module TestProgram
         Instrument = Nothing
     End Sub
 
+    ''' <summary>Sends a line to the instrument stand-in on a link of its own; returns the reply when it ends in a query.</summary>
+    Public Function Ask(line As String) As String
+        Using client As New Net.Sockets.TcpClient("127.0.0.1", Instrument.Port), reader As New IO.StreamReader(client.GetStream())
+            Dim bytes = Text.Encoding.ASCII.GetBytes(line & vbCrLf)
+            client.GetStream().Write(bytes, 0, bytes.Length)
+            Return If(line.EndsWith("?"), reader.ReadLine(), Nothing)
+        End Using
+    End Function
+
     ''' <summary>The program's start on the UI thread: Startup handler, then the main window shown.</summary>
     Public Function StartMain() As Form_Main
         Dim app As New Global.IM3570SampleApplication.My.MyApplication()
