@@ -17,6 +17,19 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub FileExitAndExitButtonCloseTheMainWindow()
+        Ui.Reset()
+        Ui.Run(Sub()
+                   Dim main = StartMain()
+                   main.終了ToolStripMenuItem.PerformClick()
+                   Assert.True(main.IsDisposed)
+                   main = StartMain()
+                   main.Btn_LCR_meascancel.PerformClick()
+                   Assert.True(main.IsDisposed)
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub CsvOutputWritesHeaderAndRows()
         Dim path = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".csv")
         Ui.Reset()
