@@ -72,9 +72,9 @@ Public Class Form_LCR_Sweep
         ' The appended line break ends the last line too; the empty entry it leaves after
         ' splitting is discarded.
         point_list = Tbx_LCR_sweeppoint_list.Text & vbCrLf
-        ' Each piece can still carry a CR or an LF, so both are stripped below before empty pieces
-        ' are dropped.
-        point = point_list.Split(vbCrLf)
+        ' Cut at LF, which ends a typed line and a CR LF line alike; a piece can still carry a CR,
+        ' so it is stripped below before empty pieces are dropped.
+        point = point_list.Split(vbLf)
         For i = 0 To point.Count - 1
             point(i) = point(i).Replace(vbCr, "")
             point(i) = point(i).Replace(vbLf, "")

@@ -173,7 +173,7 @@ Public Class RecordingTests
                 counts.AddRange({f.Pgb_LCR_meas.Value, f.Pgb_LCR_meas.Maximum, CInt(f.Lbl_LCR_meascounts.Text)})
                 f.Nbx_LCR_meascount.Value = 1 : f.Cbx_LCR_moni.Checked = True
                 f.Rbtn_LCR_V.Checked = True : f.Rbtn_LCR_excelnew.Checked = True
-                f.Tbx_LCR_sweeppoint_list.Text = "0.5" & vbCrLf & "2"
+                f.Tbx_LCR_sweeppoint_list.Text = "0.5" & vbLf & "2"
                 f.Btn_LCR_measstart.PerformClick()
                 counts.Add(Variable.level)
                 f.Rbtn_LCR_CV.Checked = True : f.Rbtn_LCR_excel.Checked = True
