@@ -112,7 +112,9 @@ Public Class Form_LCR_Interval
             Lbl_LCR_meascounts.Text = count
 
             ''　測定間隔待ち
-            TmrWaitMin(Nbx_LCR_time.Value)
+            If count < Nbx_LCR_meascount.Value Then
+                TmrWaitMin(Nbx_LCR_time.Value)
+            End If
         Next
 
         If (flag_meascheck = True) Then

@@ -139,8 +139,10 @@ Public Class Form_LCR_Sweep
             End If
             Call TrgMeas()
             Lbl_LCR_meascounts.Text = i
-            ' The wait also follows the last repeat.
-            Call TmrWaitMin(Nbx_LCR_time.Value)
+            ' No wait follows the last repeat.
+            If i < Nbx_LCR_meascount.Value Then
+                Call TmrWaitMin(Nbx_LCR_time.Value)
+            End If
         Next i
         ' The flag stays True only if every repeat ran without a stop.
         If flag_meascheck = True Then

@@ -29,7 +29,6 @@ Module LAN
             If result = True Then
                 Try
                     ''ポートのオープン
-                    objTcpClient = New TcpClient()
                     ' This sets the socket buffer, while each receive call reads at most 256
                     ' bytes.
                     objTcpClient.ReceiveBufferSize = 1024

@@ -73,7 +73,7 @@ Module Variable_lib
         '-----------------
         cmd = ":MODE " & val
         ' Variable.mode is not changed here; in this module only InitMode writes it.
-        ret = InterfaceLib.WriteData(cmd)
+        InterfaceLib.WriteData(cmd)
 
         '-----------------
         ' Err Check
