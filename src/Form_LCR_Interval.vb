@@ -150,7 +150,7 @@ Public Class Form_LCR_Interval
 
         ''メータにTrg発行
         Call WriteData("*TRG;")
-        Call WriteReadData(":MEAS?", data_measdata, 999999999)
+        Call WriteReadData(":MEAS?", data_measdata, TimeoutForever)
 
         ''AC Status,DC Status出力
         data_outputbuf = data_outputbuf + data_measdata
@@ -158,7 +158,7 @@ Public Class Form_LCR_Interval
         ''Monitorデータの書き込み
         If (Cbx_LCR_moni.Checked = True) Then
             ''AC V,I / DC V,Iの読み込み
-            Call WriteReadData(":MONI?", data_measdata, 5000)
+            Call WriteReadData(":MONI?", data_measdata, TimeoutDefault)
             ' These values fill the four monitor columns that SaveData adds to the header only
             ' when the same checkbox is set.
             data_outputbuf = data_outputbuf + "," + data_measdata

@@ -202,7 +202,7 @@ Public Class Form_LCR_ReturnKey
         End If
 
         'データの取得
-        Call WriteReadData(":MEAS?", GetValue, 999999999)
+        Call WriteReadData(":MEAS?", GetValue, TimeoutForever)
 
         ' The reply's fields must line up with the status and parameter columns that SaveData
         ' wrote in the header.
@@ -211,7 +211,7 @@ Public Class Form_LCR_ReturnKey
         If Cbx_LCR_moni.Checked = True Then
 
             'モニタ値取得
-            Call WriteReadData(":MONI?", GetValue, 5000)
+            Call WriteReadData(":MONI?", GetValue, TimeoutDefault)
 
             ' GetValue now holds the monitor reply, which fills the four monitor columns added to
             ' the header.

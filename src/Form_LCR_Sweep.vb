@@ -182,10 +182,10 @@ Public Class Form_LCR_Sweep
             ' the header built in SaveData must keep this order.
             money = point(i) & ","
             Call WriteData("*TRG;")
-            Call WriteReadData(":MEAS?", measstr, 999999999)
+            Call WriteReadData(":MEAS?", measstr, TimeoutForever)
             money = money & measstr
             If Cbx_LCR_moni.Checked = True Then
-                Call WriteReadData(":MONI?", measstr, 5000)
+                Call WriteReadData(":MONI?", measstr, TimeoutDefault)
                 money = money & "," & measstr
             End If
             Pgb_LCR_meas.Value += 1

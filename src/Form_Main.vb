@@ -124,9 +124,9 @@ Public Class Form_Main
         End If
         '通信確認
         If bResult Then
-            ' The identity query has a 5000 ms limit, and only a reply containing
+            ' The identity query has the default time limit, and only a reply containing
             ' "BRILAVEL,IM3570," counts as a good link.
-            bResult = InterfaceLib.WriteReadData("*idn?", rcvData, 5000)
+            bResult = InterfaceLib.WriteReadData("*idn?", rcvData, TimeoutDefault)
             If bResult Then
                 ' Any other instrument, or an empty reply, makes the open fail even though the
                 ' port itself opened.
@@ -224,9 +224,9 @@ Public Class Form_Main
                         Exit Do
                     End If
                 End If
-                ' A timeout of 999999999 means wait with no limit; any other value ends with a
+                ' TimeoutForever means wait with no limit; any other value ends with a
                 ' message and False once that many ms pass.
-                If timeout <> 999999999 Then
+                If timeout <> TimeoutForever Then
                     If wk.ElapsedMilliseconds >= timeout Then
                         MsgBox(My.Resources.Timeout)
                         bResult = False

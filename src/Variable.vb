@@ -425,7 +425,7 @@ Module Variable
         ' events since the previous read.
         InterfaceLib.WriteReadData("*ESR?", ret, TimeoutDefault)
         'err値
-        ret = (CLng(ret) And &H38)
+        ret = (CLng(ret) And (ESR.CME Or ESR.EXE Or ESR.DDE))
         If ret = 0 Then
             check = True
         End If

@@ -55,8 +55,8 @@ Module Variable_lib
         Dim cmd As String = ":MEAS?"
         Dim data As String = val
 
-        ' The third argument is much larger than the 5000 that the setting queries pass.
-        InterfaceLib.WriteReadData(cmd, data, &H3B9AC9FF)
+        ' Waits with no time limit, unlike the setting queries.
+        InterfaceLib.WriteReadData(cmd, data, TimeoutForever)
 
         val = data
 
@@ -269,7 +269,7 @@ Module Variable_lib
         cmd = ""
         data = ""
         cmd = "PAR1?"
-        InterfaceLib.WriteReadData(cmd, data, 5000)
+        InterfaceLib.WriteReadData(cmd, data, TimeoutDefault)
 
         '-----------------
         ' Err Check
@@ -285,7 +285,7 @@ Module Variable_lib
 
 
         cmd = "PAR2?"
-        InterfaceLib.WriteReadData(cmd, data, 5000)
+        InterfaceLib.WriteReadData(cmd, data, TimeoutDefault)
 
         '-----------------
         ' Err Check
@@ -298,7 +298,7 @@ Module Variable_lib
         End If
 
         cmd = "PAR3?"
-        InterfaceLib.WriteReadData(cmd, data, 5000)
+        InterfaceLib.WriteReadData(cmd, data, TimeoutDefault)
 
         '-----------------
         ' Err Check
@@ -311,7 +311,7 @@ Module Variable_lib
         End If
 
         cmd = "PAR4?"
-        InterfaceLib.WriteReadData(cmd, data, 5000)
+        InterfaceLib.WriteReadData(cmd, data, TimeoutDefault)
 
         '-----------------
         ' Err Check
@@ -378,7 +378,7 @@ Module Variable_lib
         cmd = ""
         data = ""
         cmd = ":FREQ?"
-        InterfaceLib.WriteReadData(cmd, data, 5000)
+        InterfaceLib.WriteReadData(cmd, data, TimeoutDefault)
 
         '-----------------
         ' Err Check
@@ -441,7 +441,7 @@ Module Variable_lib
         cmd = ""
         data = ""
         cmd = ":LEV?"
-        InterfaceLib.WriteReadData(cmd, data, 5000)
+        InterfaceLib.WriteReadData(cmd, data, TimeoutDefault)
 
         '-----------------
         ' Err Check
@@ -508,7 +508,7 @@ Module Variable_lib
         '-----------------
         data = ""
         cmd = ":DCR:LEV?"
-        InterfaceLib.WriteReadData(cmd, data, 5000)
+        InterfaceLib.WriteReadData(cmd, data, TimeoutDefault)
 
         '-----------------
         ' Err Check
@@ -610,7 +610,7 @@ Module Variable_lib
         '-----------------
         data = ""
         cmd = ":LEV:VOLT?"
-        InterfaceLib.WriteReadData(cmd, data, 5000)
+        InterfaceLib.WriteReadData(cmd, data, TimeoutDefault)
 
         '-----------------
         ' Err Check
@@ -623,7 +623,7 @@ Module Variable_lib
         End If
 
         cmd = ":LEV:CVOLT?"
-        InterfaceLib.WriteReadData(cmd, data, 5000)
+        InterfaceLib.WriteReadData(cmd, data, TimeoutDefault)
 
         '-----------------
         ' Err Check
@@ -636,7 +636,7 @@ Module Variable_lib
         End If
 
         cmd = ":LEV:CCURR?"
-        InterfaceLib.WriteReadData(cmd, data, 5000)
+        InterfaceLib.WriteReadData(cmd, data, TimeoutDefault)
 
         '-----------------
         ' Err Check
@@ -728,7 +728,7 @@ Module Variable_lib
         '-----------------
         data = ""
         cmd = ":DCR:LEV:VOLT?"
-        InterfaceLib.WriteReadData(cmd, data, 5000)
+        InterfaceLib.WriteReadData(cmd, data, TimeoutDefault)
 
         '-----------------
         ' Err Check
@@ -741,7 +741,7 @@ Module Variable_lib
         End If
 
         cmd = ":DCR:LEV:CVOLT?"
-        InterfaceLib.WriteReadData(cmd, data, 5000)
+        InterfaceLib.WriteReadData(cmd, data, TimeoutDefault)
 
         '-----------------
         ' Err Check
@@ -754,7 +754,7 @@ Module Variable_lib
         End If
 
         cmd = ":DCR:LEV:CCURR?"
-        InterfaceLib.WriteReadData(cmd, data, 5000)
+        InterfaceLib.WriteReadData(cmd, data, TimeoutDefault)
 
         '-----------------
         ' Err Check
@@ -814,7 +814,7 @@ Module Variable_lib
         '-----------------
         data = ""
         cmd = ":LIM?"
-        InterfaceLib.WriteReadData(cmd, data, 5000)
+        InterfaceLib.WriteReadData(cmd, data, TimeoutDefault)
 
         '-----------------
         ' Err Check
@@ -876,7 +876,7 @@ Module Variable_lib
         '-----------------
         data = ""
         cmd = ":DCR:LIM?"
-        InterfaceLib.WriteReadData(cmd, data, 5000)
+        InterfaceLib.WriteReadData(cmd, data, TimeoutDefault)
 
         '-----------------
         ' Err Check
@@ -978,7 +978,7 @@ Module Variable_lib
 
         data = ""
         cmd = ":LIM:CURR?"
-        InterfaceLib.WriteReadData(cmd, data, 5000)
+        InterfaceLib.WriteReadData(cmd, data, TimeoutDefault)
 
         '-----------------
         ' Err Check
@@ -991,7 +991,7 @@ Module Variable_lib
         End If
 
         cmd = ":LIM:CURR?"
-        InterfaceLib.WriteReadData(cmd, data, 5000)
+        InterfaceLib.WriteReadData(cmd, data, TimeoutDefault)
 
         '-----------------
         ' Err Check
@@ -1004,7 +1004,7 @@ Module Variable_lib
         End If
 
         cmd = ":LIM:VOLT?"
-        InterfaceLib.WriteReadData(cmd, data, 5000)
+        InterfaceLib.WriteReadData(cmd, data, TimeoutDefault)
 
         '-----------------
         ' Err Check
@@ -1099,7 +1099,7 @@ Module Variable_lib
 
         data = ""
         cmd = ":DCR:LIM:CURR?"
-        InterfaceLib.WriteReadData(cmd, data, 5000)
+        InterfaceLib.WriteReadData(cmd, data, TimeoutDefault)
 
         '-----------------
         ' Err Check
@@ -1112,7 +1112,7 @@ Module Variable_lib
         End If
 
         cmd = ":DCR:LIM:CURR?"
-        InterfaceLib.WriteReadData(cmd, data, 5000)
+        InterfaceLib.WriteReadData(cmd, data, TimeoutDefault)
 
         '-----------------
         ' Err Check
@@ -1125,7 +1125,7 @@ Module Variable_lib
         End If
 
         cmd = ":DCR:LIM:VOLT?"
-        InterfaceLib.WriteReadData(cmd, data, 5000)
+        InterfaceLib.WriteReadData(cmd, data, TimeoutDefault)
 
         '-----------------
         ' Err Check
@@ -1184,7 +1184,7 @@ Module Variable_lib
 
         data = ""
         cmd = ":RANG:AUTO?"
-        InterfaceLib.WriteReadData(cmd, data, 5000)
+        InterfaceLib.WriteReadData(cmd, data, TimeoutDefault)
 
         '-----------------
         ' Err Check
@@ -1247,7 +1247,7 @@ Module Variable_lib
 
         data = ""
         cmd = ":DCR:RANG:AUTO?"
-        InterfaceLib.WriteReadData(cmd, data, 5000)
+        InterfaceLib.WriteReadData(cmd, data, TimeoutDefault)
 
         '-----------------
         ' Err Check
@@ -1311,7 +1311,7 @@ Module Variable_lib
         '-----------------
         data = ""
         cmd = ":RANG?"
-        InterfaceLib.WriteReadData(cmd, data, 5000)
+        InterfaceLib.WriteReadData(cmd, data, TimeoutDefault)
 
         '-----------------
         ' Err Check
@@ -1372,7 +1372,7 @@ Module Variable_lib
 
         data = ""
         cmd = ":DCR:RANG?"
-        InterfaceLib.WriteReadData(cmd, data, 5000)
+        InterfaceLib.WriteReadData(cmd, data, TimeoutDefault)
 
         '-----------------
         ' Err Check
@@ -1435,7 +1435,7 @@ Module Variable_lib
         '-----------------
         data = ""
         cmd = ":RANG:LOWZ?"
-        InterfaceLib.WriteReadData(cmd, data, 5000)
+        InterfaceLib.WriteReadData(cmd, data, TimeoutDefault)
 
         '-----------------
         ' Err Check
@@ -1499,7 +1499,7 @@ Module Variable_lib
         '-----------------
         data = ""
         cmd = ":DCR:RANG:LOWZ?"
-        InterfaceLib.WriteReadData(cmd, data, 5000)
+        InterfaceLib.WriteReadData(cmd, data, TimeoutDefault)
 
         '-----------------
         ' Err Check
@@ -1563,7 +1563,7 @@ Module Variable_lib
         '-----------------
         data = ""
         cmd = ":SPEE?"
-        InterfaceLib.WriteReadData(cmd, data, 5000)
+        InterfaceLib.WriteReadData(cmd, data, TimeoutDefault)
 
         '-----------------
         ' Err Check
@@ -1631,7 +1631,7 @@ Module Variable_lib
 
         data = ""
         cmd = ":DCR:SPEE?"
-        InterfaceLib.WriteReadData(cmd, data, 5000)
+        InterfaceLib.WriteReadData(cmd, data, TimeoutDefault)
 
         '-----------------
         ' Err Check
@@ -1698,7 +1698,7 @@ Module Variable_lib
 
         data = ""
         cmd = ":TRIG?"
-        InterfaceLib.WriteReadData(cmd, data, 5000)
+        InterfaceLib.WriteReadData(cmd, data, TimeoutDefault)
 
         '-----------------
         ' Err Check
@@ -1760,7 +1760,7 @@ Module Variable_lib
 
         data = ""
         cmd = ":AVER?"
-        InterfaceLib.WriteReadData(cmd, data, 5000)
+        InterfaceLib.WriteReadData(cmd, data, TimeoutDefault)
 
         '-----------------
         ' Err Check
@@ -1822,7 +1822,7 @@ Module Variable_lib
         '-----------------
         data = ""
         cmd = ":DCR:AVER?"
-        InterfaceLib.WriteReadData(cmd, data, 5000)
+        InterfaceLib.WriteReadData(cmd, data, TimeoutDefault)
 
         '-----------------
         ' Err Check
@@ -1888,7 +1888,7 @@ Module Variable_lib
 
         data = ""
         cmd = "TRIG:DELay?"
-        InterfaceLib.WriteReadData(cmd, data, 5000)
+        InterfaceLib.WriteReadData(cmd, data, TimeoutDefault)
 
         '-----------------
         ' Err Check
@@ -1947,7 +1947,7 @@ Module Variable_lib
 
         data = ""
         cmd = ":DCR:DEL?"
-        InterfaceLib.WriteReadData(cmd, data, 5000)
+        InterfaceLib.WriteReadData(cmd, data, TimeoutDefault)
 
         '-----------------
         ' Err Check
@@ -2006,7 +2006,7 @@ Module Variable_lib
 
         data = ""
         cmd = "DCB?"
-        InterfaceLib.WriteReadData(cmd, data, 5000)
+        InterfaceLib.WriteReadData(cmd, data, TimeoutDefault)
 
         '-----------------
         ' Err Check
@@ -2067,7 +2067,7 @@ Module Variable_lib
         '-----------------
         data = ""
         cmd = "DCB:LEV?"
-        InterfaceLib.WriteReadData(cmd, data, 5000)
+        InterfaceLib.WriteReadData(cmd, data, TimeoutDefault)
 
         '-----------------
         ' Err Check
@@ -2126,7 +2126,7 @@ Module Variable_lib
         '-----------------
         data = ""
         cmd = ":DCR:ADJ?"
-        InterfaceLib.WriteReadData(cmd, data, 5000)
+        InterfaceLib.WriteReadData(cmd, data, TimeoutDefault)
 
         '-----------------
         ' Err Check
@@ -2220,7 +2220,7 @@ Module Variable_lib
 
         data = ""
         cmd = ":SWE:MAIN:SOUR?"
-        InterfaceLib.WriteReadData(cmd, data, 5000)
+        InterfaceLib.WriteReadData(cmd, data, TimeoutDefault)
 
         '-----------------
         ' Err Check
@@ -2287,7 +2287,7 @@ Module Variable_lib
 
         data = ""
         cmd = ":SWE:DRAW?"
-        InterfaceLib.WriteReadData(cmd, data, 5000)
+        InterfaceLib.WriteReadData(cmd, data, TimeoutDefault)
 
         '-----------------
         ' Err Check
@@ -2360,7 +2360,7 @@ Module Variable_lib
 
         data = ""
         cmd = "SWE:PDEL?"
-        InterfaceLib.WriteReadData(cmd, data, 5000)
+        InterfaceLib.WriteReadData(cmd, data, TimeoutDefault)
 
         '-----------------
         ' Err Check
@@ -2440,7 +2440,7 @@ Module Variable_lib
 
         data = ""
         cmd = ":LIST:STAR:STOP?"
-        InterfaceLib.WriteReadData(cmd, data, 5000)
+        InterfaceLib.WriteReadData(cmd, data, TimeoutDefault)
 
         '-----------------
         ' Err Check
@@ -2466,7 +2466,7 @@ Module Variable_lib
         End If
 
         cmd = ":LIST:CENT?"
-        InterfaceLib.WriteReadData(cmd, data, 5000)
+        InterfaceLib.WriteReadData(cmd, data, TimeoutDefault)
 
         '-----------------
         ' Err Check
@@ -2483,7 +2483,7 @@ Module Variable_lib
         End If
 
         cmd = ":LIST:STAR:STEP?"
-        InterfaceLib.WriteReadData(cmd, data, 5000)
+        InterfaceLib.WriteReadData(cmd, data, TimeoutDefault)
 
         '-----------------
         ' Err Check
@@ -2498,7 +2498,7 @@ Module Variable_lib
         End If
 
         cmd = ":LIST:INT?"
-        InterfaceLib.WriteReadData(cmd, data, 5000)
+        InterfaceLib.WriteReadData(cmd, data, TimeoutDefault)
 
         '-----------------
         ' Err Check
@@ -2560,7 +2560,7 @@ Module Variable_lib
 
         data = ""
         cmd = ":SWE:TRIG?"
-        InterfaceLib.WriteReadData(cmd, data, 5000)
+        InterfaceLib.WriteReadData(cmd, data, TimeoutDefault)
 
         '-----------------
         ' Err Check
