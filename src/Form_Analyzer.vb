@@ -22,18 +22,18 @@ Public Class Form_Analyzer
         Call CheckCommandErr()
 
         '計測モードセット
-        SetMode(modeStr(1))
+        SetMode(modeStr(_MODE.ANALYZER))
 
         'ANA SETUP同期処理
         If Reset() = False Then
             ' Sweep settings are synced and sent only when Reset() returns False.
             Call SyncANAset()
-            Call SetSweepPoint(0, Sweep.sweep1_start, Sweep.sweep1_stop, Sweep.sweep_num, Sweep.sweep1_scale)
+            Call SetSweepPoint(_SWEEPNOMMODE.START_STOP, Sweep.sweep1_start, Sweep.sweep1_stop, Sweep.sweep_num, Sweep.sweep1_scale)
         End If
 
         'メイントリガー設定
-        SetMode(modeStr(1))                         'トリガーの設定はSYSTEM画面（PARAMETER画面）でのみ設定可能
-        SetSweepTrig(0)                             '計測ポイントに同期してメイントリガーを設定
+        SetMode(modeStr(_MODE.ANALYZER))            'トリガーの設定はSYSTEM画面（PARAMETER画面）でのみ設定可能
+        SetSweepTrig(_SWEEPTRIG.SEQUENTIAL)         '計測ポイントに同期してメイントリガーを設定
 
         'MEASのPARAMETERを強制設定 Cs-Rs限定 （下位に2つ表示）
         SetMeasVal("6")
@@ -106,7 +106,7 @@ Public Class Form_Analyzer
         Call GetMeasure(val)
         ' The reply is split on commas into one flat list. Each sweep point takes one token for
         ' the source value, then one for para1 and one for para2, but only while that parameter is
-        ' not 15. With 3 points and both parameters on, 9 tokens are read; with para2 off, 6. A
+        ' not OFF. With 3 points and both parameters on, 9 tokens are read; with para2 off, 6. A
         ' shorter reply makes vals(point) throw IndexOutOfRangeException.
         Dim vals As String() = val.Split(","c)
 
@@ -129,17 +129,17 @@ Public Class Form_Analyzer
             sweepcount = sweepcount + 1
 
             'para1
-            If (para(0) <> 15) Then
+            If (para(0) <> PARAMETER.OFF) Then
                 SweepMeas(readrow).para1 = vals(point)
                 point = point + 1
             Else
-                ' A parameter set to 15 consumes no token and is stored as 0, so the table still
+                ' A parameter set to OFF consumes no token and is stored as 0, so the table still
                 ' shows a value in its column.
                 SweepMeas(readrow).para1 = 0
             End If
 
             'para2
-            If (para(2) <> 15) Then
+            If (para(2) <> PARAMETER.OFF) Then
                 SweepMeas(readrow).para2 = vals(point)
                 point = point + 1
             Else
@@ -176,7 +176,7 @@ Public Class Form_Analyzer
 
         'noneをcheck
         '左軸
-        If (para(0) <> 15) Then
+        If (para(0) <> PARAMETER.OFF) Then
             '左軸
             Chart.Series("Parameter1").Enabled = True
         Else
@@ -189,7 +189,7 @@ Public Class Form_Analyzer
         Chart.ChartAreas("ChartArea").AxisY.MajorGrid.Enabled = True
 
         '右軸
-        If (para(2) <> 15) Then
+        If (para(2) <> PARAMETER.OFF) Then
             Chart.Series("Parameter2").Enabled = True
         Else
             Chart.Series("Parameter2").Enabled = False
@@ -220,7 +220,7 @@ Public Class Form_Analyzer
         If sweepcount > 0 Then
             '依存チェック(SWP数>0）
             '  para0=off以外 かつ　Yx軸がLogの場合
-            If (Variable.para(0) <> 15) AndAlso (Chart.ChartAreas("ChartArea").AxisY.IsLogarithmic = True) Then
+            If (Variable.para(0) <> PARAMETER.OFF) AndAlso (Chart.ChartAreas("ChartArea").AxisY.IsLogarithmic = True) Then
                 'Check用の計測値をチェック(0)
                 If CheckMinus(0) = False Then
                     '依存性を解除(SWP数>0）
@@ -231,7 +231,7 @@ Public Class Form_Analyzer
                 End If
             End If
             '  para2=off以外 かつ　Y2x軸がLogの場合
-            If (Variable.para(2) <> 15) Then
+            If (Variable.para(2) <> PARAMETER.OFF) Then
                 If (Chart.ChartAreas("ChartArea").AxisY2.IsLogarithmic = True) Then
                     'Check用の計測値をチェック(1)
                     If CheckMinus(1) = False Then
@@ -257,10 +257,10 @@ Public Class Form_Analyzer
         para2_max = 0
 
         '横軸の範囲設定
-        If (Variable.Sweep.sweep_set_mode = 3) Then
+        If (Variable.Sweep.sweep_set_mode = _SWEEPNOMMODE.INTERVAL) Then
             '等間隔の場合はポイント数
             Chart.ChartAreas("ChartArea").AxisX.Minimum = 0
-            ' In sweep_set_mode 3 the X axis is the point index. 201 points give a range of 0 to
+            ' In the INTERVAL sweep_set_mode the X axis is the point index. 201 points give a range of 0 to
             ' 200.
             Chart.ChartAreas("ChartArea").AxisX.Maximum = Variable.Sweep.sweep_num - 1
         Else
@@ -277,7 +277,7 @@ Public Class Form_Analyzer
             If (CheckMeasError(SweepMeas(readrow).para1) = True) Then
                 ' Only values that pass CheckMeasError are plotted and counted in min and max. The
                 ' table and the CSV still list every row.
-                If (Variable.Sweep.sweep_set_mode = 3) Then
+                If (Variable.Sweep.sweep_set_mode = _SWEEPNOMMODE.INTERVAL) Then
                     '等間隔の場合はポイント数
                     Chart.Series("Parameter1").Points.Add(New DataPoint(readrow, SweepMeas(readrow).para1))
                 Else
@@ -294,7 +294,7 @@ Public Class Form_Analyzer
             End If
             'para2
             If (CheckMeasError(SweepMeas(readrow).para2) = True) Then
-                If (Variable.Sweep.sweep_set_mode = 3) Then
+                If (Variable.Sweep.sweep_set_mode = _SWEEPNOMMODE.INTERVAL) Then
                     '等間隔の場合はポイント数
                     Chart.Series("Parameter2").Points.Add(New DataPoint(readrow, SweepMeas(readrow).para2))
                 Else
@@ -426,12 +426,12 @@ Public Class Form_Analyzer
             'ヘッダー
             writer.Write("No.")
             writer.Write("," & sweepmainStr(Sweep.main_source) & "(" & sweepmainunitStr(Sweep.main_source) & ")")
-            ' Columns for parameters set to 15 are skipped here and in every data row, so the
+            ' Columns for parameters set to OFF are skipped here and in every data row, so the
             ' header and the rows keep the same column count.
-            If (para(0) <> 15) Then
+            If (para(0) <> PARAMETER.OFF) Then
                 writer.Write("," & paralabel(para(0)))
             End If
-            If (para(2) <> 15) Then
+            If (para(2) <> PARAMETER.OFF) Then
                 writer.Write("," & paralabel(para(2)))
             End If
             writer.Write(vbCrLf)
@@ -440,10 +440,10 @@ Public Class Form_Analyzer
             For readrow = 0 To Sweep.sweep_num - 1
                 writer.Write(Convert.ToString(readrow + 1))
                 writer.Write("," & Convert.ToString(SweepMeas(readrow).point))
-                If (para(0) <> 15) Then
+                If (para(0) <> PARAMETER.OFF) Then
                     writer.Write("," & Convert.ToString(SweepMeas(readrow).para1))
                 End If
-                If (para(2) <> 15) Then
+                If (para(2) <> PARAMETER.OFF) Then
                     writer.Write("," & Convert.ToString(SweepMeas(readrow).para2))
                 End If
                 writer.Write(vbCrLf)

@@ -39,23 +39,23 @@ Public Class Form_Analyzer_Set
     End Sub
 
     Private Sub InitParameter()
-        ' The combo holds 15 items, so its last index is 14. A stored 14 is rewritten to 15, and
-        ' 15 maps back to index 14, the same form SetParameter stores.
+        ' The combo holds 15 items, so its last index, 14, is OFF. A stored DC is rewritten to OFF,
+        ' and OFF maps back to index 14, the same form SetParameter stores.
         Select Case Variable.para(0)
-            Case 14
-                Variable.para(0) = 15
+            Case PARAMETER.DC
+                Variable.para(0) = PARAMETER.OFF
                 Cbx_ANA_Parameter1.SelectedIndex = 14
-            Case 15
+            Case PARAMETER.OFF
                 Cbx_ANA_Parameter1.SelectedIndex = 14
             Case Else
                 Cbx_ANA_Parameter1.SelectedIndex = Variable.para(0)
         End Select
 
         Select Case Variable.para(2)
-            Case 14
-                Variable.para(2) = 15
+            Case PARAMETER.DC
+                Variable.para(2) = PARAMETER.OFF
                 Cbx_ANA_Parameter2.SelectedIndex = 14
-            Case 15
+            Case PARAMETER.OFF
                 Cbx_ANA_Parameter2.SelectedIndex = 14
             Case Else
                 Cbx_ANA_Parameter2.SelectedIndex = Variable.para(2)
@@ -220,9 +220,9 @@ Public Class Form_Analyzer_Set
             InterfaceLib.WriteData("PAR1 " + Variable.paracmdana(Cbx_ANA_Parameter1.SelectedIndex))
             err = Variable.CheckCommandErr()
             If err = True Then
-                ' Index 14 is stored as 15, the form that InitParameter maps back.
+                ' Index 14 is stored as OFF, the form that InitParameter maps back.
                 If Cbx_ANA_Parameter1.SelectedIndex = 14 Then
-                    Variable.para(0) = 15
+                    Variable.para(0) = PARAMETER.OFF
                 Else
                     Variable.para(0) = Cbx_ANA_Parameter1.SelectedIndex
                 End If
@@ -236,7 +236,7 @@ Public Class Form_Analyzer_Set
             err = Variable.CheckCommandErr()
             If err = True Then
                 If Cbx_ANA_Parameter2.SelectedIndex = 14 Then
-                    Variable.para(2) = 15
+                    Variable.para(2) = PARAMETER.OFF
                 Else
                     Variable.para(2) = Cbx_ANA_Parameter2.SelectedIndex
                 End If

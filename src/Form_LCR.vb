@@ -14,14 +14,14 @@ Public Class Form_LCR
         ' errors from the setup below.
         Call CheckCommandErr()      'コマンドエラーチェック
 
-        Call SetMode(modeStr(0))            'モードをLCR測定にする
+        Call SetMode(modeStr(_MODE.LCR))    'モードをLCR測定にする
 
         'まず全体のコマンドをリセットしてエラーならば設定を同期する
         If Not Reset() Then
             Call SyncLCRset()
         End If
 
-        Call SetTrig(1)             'トリガー設定
+        Call SetTrig(_TRIG.EXT)     'トリガー設定
         Call SetMeasVal("18")
 
 
@@ -85,7 +85,7 @@ Public Class Form_LCR
     'パラメータ更新
     Private Sub UpdateParameter()
 
-        ' Each entry of para indexes paralabel; 15 means the parameter is OFF.
+        ' Each entry of para indexes paralabel.
         Btn_LCR_para1.Text = paralabel(para(0))     'パラメータの更新
         Btn_LCR_para2.Text = paralabel(para(1))
         Btn_LCR_para3.Text = paralabel(para(2))
@@ -131,29 +131,29 @@ Public Class Form_LCR
         'AC/DCで取り出すデータの位置を変更する
         
         Select Case meas_mode
-            Case 0                                  'AC測定
+            Case AC_DC.AC                           'AC測定
                 itemnum = 1
-            Case 2                                  'DCR測定
+            Case AC_DC.ACDC                         'DCR測定
                 itemnum = 2
-            Case 1                                  'DC測定
+            Case AC_DC.DC                           'DC測定
                 itemnum = 1
         End Select
         
        
         For i = 0 To 3                              '測定項目の数だけ
 
-            If para(i) = 15 Then                    '測定値OFFの時
+            If para(i) = PARAMETER.OFF Then         '測定値OFFの時
 
                 measure_array(i) = ""
             Else
-                ' A DCR parameter (14) in DCR mode is judged by the second status field. Every
+                ' A DCR parameter in DCR mode is judged by the second status field. Every
                 ' other case is judged by the first.
-                If para(i) = 14 And meas_mode = 2 Then  'DCRの時
+                If para(i) = PARAMETER.DC And meas_mode = AC_DC.ACDC Then  'DCRの時
 
                     measure_array(i) = ConverMeasureValue(strVal(1), strVal(itemnum))
 
                     'DCRの測定状態が正常な値のとき
-                    If (strVal(1) = "0") Or (strVal(1) = "2") Or (strVal(1) = "3") Or (strVal(1) = "4") Or (strVal(1) = "5") Then
+                    If (strVal(1) = NO_ERR) Or (strVal(1) = REFERR) Or (strVal(1) = DSPOUT) Or (strVal(1) = LEVERR) Or (strVal(1) = HIZERR) Then
                         measure_array(i) += unitStr(para(i))
                     End If
 
@@ -161,14 +161,14 @@ Public Class Form_LCR
 
                     measure_array(i) = ConverMeasureValue(strVal(0), strVal(itemnum))
                     '測定状態が正常な値のとき
-                    If (strVal(0) = "0") Or (strVal(0) = "2") Or (strVal(0) = "3") Or (strVal(0) = "4") Or (strVal(0) = "5") Then
+                    If (strVal(0) = NO_ERR) Or (strVal(0) = REFERR) Or (strVal(0) = DSPOUT) Or (strVal(0) = LEVERR) Or (strVal(0) = HIZERR) Then
                         measure_array(i) += unitStr(para(i))
                     End If
 
                 End If
 
                 ' Only parameters that are not OFF consume a field, so the values are packed in
-                ' display order. For example, in AC mode with para = {a, 15, b, c}, box 1 gets
+                ' display order. For example, in AC mode with para = {a, OFF, b, c}, box 1 gets
                 ' strVal(1), box 3 gets strVal(2) and box 4 gets strVal(3).
                 itemnum += 1                        '取り出す測定データの位置をずらす
 
@@ -327,7 +327,7 @@ Public Class Form_LCR
     'メニューからタイムインターバル測定画面への移動
     Private Sub タイムインターバル測定ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles タイムインターバル測定ToolStripMenuItem.Click
         ' With all four parameters OFF there is nothing to record, so the screen is not opened.
-        If (para(0) = 15 And para(1) = 15 And para(2) = 15 And para(3) = 15) Then
+        If (para(0) = PARAMETER.OFF And para(1) = PARAMETER.OFF And para(2) = PARAMETER.OFF And para(3) = PARAMETER.OFF) Then
             MsgBox(My.Resources.Allparaoff)
         Else
             ' The main form is hidden while the child screen is modal. The settings are read again
@@ -404,7 +404,7 @@ Public Class Form_LCR
     End Sub
 
     Private Sub 周波数電圧電流特性ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 周波数電圧電流特性ToolStripMenuItem.Click
-        If (para(0) = 15 And para(1) = 15 And para(2) = 15 And para(3) = 15) Then
+        If (para(0) = PARAMETER.OFF And para(1) = PARAMETER.OFF And para(2) = PARAMETER.OFF And para(3) = PARAMETER.OFF) Then
             MsgBox(My.Resources.Allparaoff)
         Else
             Me.Visible = False
@@ -417,7 +417,7 @@ Public Class Form_LCR
     End Sub
 
     Private Sub リターンキーを押した時に取り込みToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles リターンキーを押した時に取り込みToolStripMenuItem.Click
-        If (para(0) = 15 And para(1) = 15 And para(2) = 15 And para(3) = 15) Then
+        If (para(0) = PARAMETER.OFF And para(1) = PARAMETER.OFF And para(2) = PARAMETER.OFF And para(3) = PARAMETER.OFF) Then
             MsgBox(My.Resources.Allparaoff)
         Else
             Me.Visible = False

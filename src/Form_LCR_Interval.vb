@@ -34,13 +34,12 @@ Public Class Form_LCR_Interval
         BtnDisable()
         flag_meascheck = False
 
-        ' OpenStream takes 0 for a new workbook, 1 for an existing one and 2 for CSV.
         If (Rbtn_LCR_excelnew.Checked = True) Then
-            res = OutputData.OpenStream(0)
+            res = OutputData.OpenStream(OUTPUT_MODE.EXCEL_new)
         ElseIf (Rbtn_LCR_excel.Checked = True) Then
-            res = OutputData.OpenStream(1)
+            res = OutputData.OpenStream(OUTPUT_MODE.EXCEL)
         ElseIf (Rbtn_LCR_csv.Checked = True) Then
-            res = OutputData.OpenStream(2)
+            res = OutputData.OpenStream(OUTPUT_MODE.CSV)
         End If
 
         ' If the stream did not open, nothing is written and the controls are only re-enabled.
@@ -62,20 +61,20 @@ Public Class Form_LCR_Interval
 
         ''DATE,TIMEの書き込み
         data_outputbuf = "DATE,TIME"
-        ' 0 gives an AC column, 1 a DC column and 2 both. Any other value adds no status column.
+        ' AC gives an AC column, DC a DC column and ACDC both. OFF adds no status column.
         acdc = Variable.IsACDC()
         ''AC or DCの判断
-        If (acdc = 0) Then
+        If (acdc = AC_DC.AC) Then
             data_outputbuf = data_outputbuf + ",AC Status"
-        ElseIf (acdc = 2) Then
+        ElseIf (acdc = AC_DC.ACDC) Then
             data_outputbuf = data_outputbuf + ",AC Status,DC Status"
-        ElseIf (acdc = 1) Then
+        ElseIf (acdc = AC_DC.DC) Then
             data_outputbuf = data_outputbuf + ",DC Status"
         End If
 
         ''測定項目の書き込み
         For i = 0 To 3
-            If (Variable.para(i) <> 15) Then
+            If (Variable.para(i) <> PARAMETER.OFF) Then
                 data_outputbuf = data_outputbuf + "," + Variable.paralabel(Variable.para(i))
             End If
         Next

@@ -52,15 +52,13 @@ Public Class Form_LCR_ReturnKey
         'File出力先を開く
         '新規EXCEL
         If Rbtn_LCR_excelnew.Checked = True Then
-            ' The argument selects the output kind: 0 for a new spreadsheet, 1 for an existing
-            ' one, 2 for CSV.
-            Stream_Result = OutputData.OpenStream(0)
+            Stream_Result = OutputData.OpenStream(OUTPUT_MODE.EXCEL_new)
             'EXCEL
         ElseIf Rbtn_LCR_excel.Checked = True Then
-            Stream_Result = OutputData.OpenStream(1)
+            Stream_Result = OutputData.OpenStream(OUTPUT_MODE.EXCEL)
             'CSV
         ElseIf Rbtn_LCR_csv.Checked = True Then
-            Stream_Result = OutputData.OpenStream(2)
+            Stream_Result = OutputData.OpenStream(OUTPUT_MODE.CSV)
         End If
 
         ' No header is written when the output could not be opened.
@@ -91,7 +89,7 @@ Public Class Form_LCR_ReturnKey
         OutputData.CloseStream()
 
         'トリガをInternalに戻す
-        Call SetTrig("1")
+        Call SetTrig(_TRIG.EXT)
 
         ' MsgBox表示
         MsgBox(My.Resources.EndMeas)
@@ -113,7 +111,7 @@ Public Class Form_LCR_ReturnKey
         Dim OutputItem As String
         OutputItem = ""
 
-        ' A value other than 0, 1 or 2 adds no status column.
+        ' OFF adds no status column.
         Dim Dc_Knd As Integer
 
         'File出力項目の設定
@@ -124,13 +122,13 @@ Public Class Form_LCR_ReturnKey
         Dc_Knd = IsACDC()
 
         ' AC/DC対応機種の場合
-        If Dc_Knd = 0 Then
+        If Dc_Knd = AC_DC.AC Then
             OutputItem += ",AC Status"
             ' DCバイアス対応機種の場合
-        ElseIf Dc_Knd = 2 Then
+        ElseIf Dc_Knd = AC_DC.ACDC Then
             OutputItem += ",AC Status,DC Status"
             ' AC機種の場合
-        ElseIf Dc_Knd = 1 Then
+        ElseIf Dc_Knd = AC_DC.DC Then
             OutputItem += ",DC Status"
         End If
 
@@ -139,8 +137,8 @@ Public Class Form_LCR_ReturnKey
         ' データの設定
         For Str_Num = 0 To 3
             ' No Select以外の場合
-            If para(Str_Num) <> 15 Then
-                ' A para value of 15 marks an empty slot and adds no column, so the row has
+            If para(Str_Num) <> PARAMETER.OFF Then
+                ' A para value of OFF marks an empty slot and adds no column, so the row has
                 ' between zero and four parameter columns.
                 OutputItem = OutputItem & "," & paralabel(para(Str_Num))
             End If
@@ -159,13 +157,13 @@ Public Class Form_LCR_ReturnKey
         'Internalにチェックあれば
         If LCR_Rbtn_int.Checked = True Then
 
-            Call SetTrig("0")
+            Call SetTrig(_TRIG.INT)
 
             'Externalにチェックあれば
         ElseIf LCR_Rbtn_ext.Checked = True Then
 
             'トリガをInternalに戻す
-            Call SetTrig("1")
+            Call SetTrig(_TRIG.EXT)
 
         End If
     End Sub

@@ -20,20 +20,20 @@ Public Class Form_LCR_Sweep
     End Sub
 
     ''' <summary>
-    ''' Freq gives 0, V 1, CV 2, CC 3; with none checked the Integer default 0 is returned.
+    ''' With none checked the Integer default 0, FREQ, is returned.
     ''' </summary>
     Public Function Get_LCR_Sweepmode() As Integer
         If Rbtn_LCR_Freq.Checked = True Then
-            Get_LCR_Sweepmode = 0
+            Get_LCR_Sweepmode = LCR_SWEEP_MODE.FREQ
         End If
         If Rbtn_LCR_V.Checked = True Then
-            Get_LCR_Sweepmode = 1
+            Get_LCR_Sweepmode = LCR_SWEEP_MODE.V
         End If
         If Rbtn_LCR_CV.Checked = True Then
-            Get_LCR_Sweepmode = 2
+            Get_LCR_Sweepmode = LCR_SWEEP_MODE.CV
         End If
         If Rbtn_LCR_CC.Checked = True Then
-            Get_LCR_Sweepmode = 3
+            Get_LCR_Sweepmode = LCR_SWEEP_MODE.CC
         End If
     End Function
 
@@ -44,11 +44,11 @@ Public Class Form_LCR_Sweep
         flag_meascheck = False
         If Setpoint() = True Then
             If Rbtn_LCR_excelnew.Checked = True Then
-                ret = OutputData.OpenStream(0)
+                ret = OutputData.OpenStream(OUTPUT_MODE.EXCEL_new)
             ElseIf Rbtn_LCR_excel.Checked = True Then
-                ret = OutputData.OpenStream(1)
+                ret = OutputData.OpenStream(OUTPUT_MODE.EXCEL)
             ElseIf Rbtn_LCR_csv.Checked = True Then
-                ret = OutputData.OpenStream(2)
+                ret = OutputData.OpenStream(OUTPUT_MODE.CSV)
             End If
             ' If the stream fails to open, nothing is measured or closed.
             If ret = True Then
@@ -106,15 +106,15 @@ Public Class Form_LCR_Sweep
             sd_format = My.Resources.Current & "(" & "A" & ")"
         End If
         Select Case Variable.IsACDC()
-            Case 0
+            Case AC_DC.AC
                 sd_format = sd_format & ",AC Status"
-            Case 2
+            Case AC_DC.ACDC
                 sd_format = sd_format & ",AC Status,DC Status"
-            Case 1
+            Case AC_DC.DC
                 sd_format = sd_format & ",DC Status"
         End Select
         For i = 0 To 3
-            If para(i) <> 15 Then
+            If para(i) <> PARAMETER.OFF Then
                 sd_format = sd_format & "," & paralabel(para(i))
             End If
         Next i
@@ -162,11 +162,11 @@ Public Class Form_LCR_Sweep
         str = ""
         ' The level mode is set once per repeat before the points, and never in frequency mode.
         If Rbtn_LCR_V.Checked = True Then
-            Call SetLevel(0)
+            Call SetLevel(_LEVEL.V)
         ElseIf Rbtn_LCR_CV.Checked = True Then
-            Call SetLevel(1)
+            Call SetLevel(_LEVEL.CV)
         ElseIf Rbtn_LCR_CC.Checked = True Then
-            Call SetLevel(2)
+            Call SetLevel(_LEVEL.CC)
         End If
         For i = 0 To point.Count - 1
             If Rbtn_LCR_Freq.Checked = True Then

@@ -9,7 +9,7 @@ Public Class Form_LCR_SweepPoint
 
         Dim Sweepmode As Integer = Form_LCR_Sweep.Get_LCR_Sweepmode()
         Select Case Sweepmode
-            Case &H0                                            'Sweep mode
+            Case LCR_SWEEP_MODE.FREQ                            'Sweep mode
                 Cbx_LCR_sweep_scale.Enabled = True
             Case Else
                 ' Only frequency sweeps may choose log spacing; every other mode is forced to
@@ -109,7 +109,7 @@ Public Class Form_LCR_SweepPoint
         Dim ret As String = ""
         Dim Sweepmode As Integer = Form_LCR_Sweep.Get_LCR_Sweepmode()
         Select Case Sweepmode
-            Case &H0 'Sweep mode
+            Case LCR_SWEEP_MODE.FREQ 'Sweep mode
                 If (val < 1000) Then
                     val = ToHalfAdjust(val, 2)
                     ret = val.ToString("0.00")
@@ -137,13 +137,13 @@ Public Class Form_LCR_SweepPoint
                     val = val * 1000000
                     ret = val.ToString("0")
                 End If
-            Case &H1 'Sweep AC Voltage
+            Case LCR_SWEEP_MODE.V 'Sweep AC Voltage
                 val = ToHalfAdjust(val, 3)
                 ret = val.ToString("0.000")
-            Case &H2 'Sweep AC Constant Voltage
+            Case LCR_SWEEP_MODE.CV 'Sweep AC Constant Voltage
                 val = ToHalfAdjust(val, 3)
                 ret = val.ToString("0.000")
-            Case &H3 'Sweep AC Constant Current
+            Case LCR_SWEEP_MODE.CC 'Sweep AC Constant Current
                 val = ToHalfAdjust(val, 5)
                 ret = val.ToString("0.00000")
         End Select
@@ -156,26 +156,26 @@ Public Class Form_LCR_SweepPoint
         Dim ret As Boolean = False
         Dim Sweepmode As Integer = Form_LCR_Sweep.Get_LCR_Sweepmode()
         Select Case Sweepmode
-            Case &H0 'Sweep mode
+            Case LCR_SWEEP_MODE.FREQ 'Sweep mode
                 ' A mode outside 0 to 3 fails silently with no message.
                 If (val < 4 Or val > 5000000) Then
                     MsgBox(My.Resources.ErrFreq)
                 Else
                     ret = True
                 End If
-            Case &H1 'Sweep AC Voltage
+            Case LCR_SWEEP_MODE.V 'Sweep AC Voltage
                 If (val < 0.005 Or val > 5) Then
                     MsgBox(My.Resources.ErrV)
                 Else
                     ret = True
                 End If
-            Case &H2 'Sweep AC Constant Voltage
+            Case LCR_SWEEP_MODE.CV 'Sweep AC Constant Voltage
                 If (val < 0.005 Or val > 5) Then
                     MsgBox(My.Resources.ErrCV)
                 Else
                     ret = True
                 End If
-            Case &H3 'Sweep AC Constant Current
+            Case LCR_SWEEP_MODE.CC 'Sweep AC Constant Current
                 If (val < 0.00001 Or val > 0.1) Then
                     MsgBox(My.Resources.ErrCC)
                 Else

@@ -388,31 +388,31 @@ Module Variable
     '                    0:AC
     '                    1:DC
     Public Function IsACDC() As Integer
-        ' Returns an AC_DC value. Each para entry is compared numerically with PARAMETER.DC (14)
-        ' and PARAMETER.OFF (15); any other parameter counts as AC. For example Z, RDC, OFF, OFF
-        ' gives ACDC (2), and all OFF keeps the default 3.
+        ' Returns an AC_DC value. Each para entry is compared numerically with PARAMETER.DC and
+        ' PARAMETER.OFF; any other parameter counts as AC. For example Z, RDC, OFF, OFF gives ACDC,
+        ' and all OFF keeps the default OFF.
         Dim ACflg As Boolean = False
         Dim DCflg As Boolean = False
-        Dim para_ACDC As Integer = 3
+        Dim para_ACDC As Integer = AC_DC.OFF
 
         For index As Integer = 0 To 3
-            If (para(index) <> 14 And para(index) <> 15) Then
+            If (para(index) <> PARAMETER.DC And para(index) <> PARAMETER.OFF) Then
                 ACflg = True
             End If
 
-            If (para(index) = 14) Then
+            If (para(index) = PARAMETER.DC) Then
                 DCflg = True
             End If
         Next
 
         If (ACflg = True And DCflg = True) Then
-            para_ACDC = 2
+            para_ACDC = AC_DC.ACDC
         ElseIf (ACflg = True And DCflg = False) Then
-            para_ACDC = 0
+            para_ACDC = AC_DC.AC
         ElseIf (ACflg = False And DCflg = True) Then
-            para_ACDC = 1
+            para_ACDC = AC_DC.DC
         ElseIf (ACflg = False And DCflg = False) Then
-            para_ACDC = 3
+            para_ACDC = AC_DC.OFF
         End If
         Return para_ACDC
     End Function

@@ -94,10 +94,10 @@ Module Variable_lib
 
     'SetPara
     Public Sub InitPara()
-        Variable.para(0) = 0
-        Variable.para(1) = 15
-        Variable.para(2) = 2
-        Variable.para(3) = 15
+        Variable.para(0) = PARAMETER.Z
+        Variable.para(1) = PARAMETER.OFF
+        Variable.para(2) = PARAMETER.PH
+        Variable.para(3) = PARAMETER.OFF
     End Sub
 
     'Init Variable Basic Setup
@@ -2314,7 +2314,7 @@ Module Variable_lib
     'SetPointDelayTime
     Public Function SetPointDelayTime(ByVal val As String) As Boolean
 
-        ' In sweep set mode 3, the :LIST:INT form, nothing is sent and True is returned. In that
+        ' In the INTERVAL sweep set mode, the :LIST:INT form, nothing is sent and True is returned. In that
         ' form GetSweepPoint fills delay_time from the second field of the :LIST:INT? reply.
         Dim ret As String = False
         Dim cmd As String
@@ -2322,7 +2322,7 @@ Module Variable_lib
         '-----------------
         ' Command
         '-----------------
-        If Variable.Sweep.sweep_set_mode <> 3 Then
+        If Variable.Sweep.sweep_set_mode <> _SWEEPNOMMODE.INTERVAL Then
             If Convert.ToString(Variable.Sweep.delay_time) <> val Then
 
                 ' Compared as text against the cached delay, so differently written equal numbers
@@ -2381,8 +2381,8 @@ Module Variable_lib
     'SetSweepPoint
     Public Function SetSweepPoint(ByVal mode As String, ByVal val1 As String, ByVal val2 As String, ByVal num As String, ByVal scale As String) As Boolean
 
-        ' mode picks the command form: 0 is start and stop plus a scale from Variable.log_linStr,
-        ' 1 is centre, 2 is start and step, 3 is :LIST:INT. Only form 0 carries the scale. The
+        ' mode picks the command form: START_STOP adds a scale from Variable.log_linStr, then
+        ' CENTER_SPAN, START_STEP, and INTERVAL as :LIST:INT. Only START_STOP carries the scale. The
         ' check runs even when mode matches no case and nothing was sent. sweep_set_mode changes
         ' only after a passing check, and then every form is read back.
         Dim ret As String = False
@@ -2392,19 +2392,19 @@ Module Variable_lib
         ' Command
         '-----------------
         Select Case mode
-            Case 0
+            Case _SWEEPNOMMODE.START_STOP
                 ' Arguments are joined as given, with no validation or formatting. For example,
-                ' mode 0 with 1000, 1000000, 201 and scale 0 sends ":LIST:STAR:STOP
+                ' START_STOP with 1000, 1000000, 201 and scale 0 sends ":LIST:STAR:STOP
                 ' 1000,1000000,201," followed by log_linStr(0).
                 cmd = ":LIST:STAR:STOP " + val1 + "," + val2 + "," + num + "," + Variable.log_linStr(scale)
                 InterfaceLib.WriteData(cmd)
-            Case 1
+            Case _SWEEPNOMMODE.CENTER_SPAN
                 cmd = ":LIST:CENT " + val1 + "," + val2 + "," + num
                 InterfaceLib.WriteData(cmd)
-            Case 2
+            Case _SWEEPNOMMODE.START_STEP
                 cmd = ":LIST:STAR:STEP " + val1 + "," + val2 + "," + num
                 InterfaceLib.WriteData(cmd)
-            Case 3
+            Case _SWEEPNOMMODE.INTERVAL
                 cmd = ":LIST:INT " + val1 + "," + val2 + "," + num
                 InterfaceLib.WriteData(cmd)
         End Select
