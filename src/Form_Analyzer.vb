@@ -99,7 +99,7 @@ Public Class Form_Analyzer
     '   Note :
     '---------------------------------------------------------------------------
     Private Sub GetMeasureData()
-        Dim valcount As Integer, point As Integer
+        Dim point As Integer
         Dim val As String = ""
 
         '測定値の取得（TRIG後数秒でGetMeasureを実行するとReady表示なし）
@@ -109,9 +109,6 @@ Public Class Form_Analyzer
         ' not OFF. With 3 points and both parameters on, 9 tokens are read; with para2 off, 6. A
         ' shorter reply makes vals(point) throw IndexOutOfRangeException.
         Dim vals As String() = val.Split(","c)
-
-        '区切り文字の数
-        valcount = Len(val) - Len(val.Replace(",", ""))
 
         '測定値を配列に格納
         Dim Colmax As Integer = Sweep.sweep_num
@@ -406,7 +403,6 @@ Public Class Form_Analyzer
         'ファイル名と場所の指定
         Dim filepath As String = ""
         Dim date_now As DateTime = DateTime.Now
-        Dim Num As String = ""
         ' The default name uses hyphens and an underscore because a colon is not allowed in
         ' Windows file names.
         Dim file_name As String = date_now.ToString("yyyy-MM-dd_HH-mm-ss")

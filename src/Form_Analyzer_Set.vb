@@ -14,10 +14,10 @@ Public Class Form_Analyzer_Set
         Cbx_ANA_DCBIAS.DataSource = New String(1) {"OFF", "ON"}
         ' Runs only after every combo is bound, because setting SelectedIndex on an empty list
         ' throws.
-        IniteData()
+        InitData()
     End Sub
 
-    Private Sub IniteData()
+    Private Sub InitData()
         InitParameter()
         ' InitSource must run before InitSweepPoint. Selecting the source fires its handler, which
         ' fills the sweep boxes with defaults, and InitSweepPoint then writes the stored values

@@ -150,7 +150,7 @@ Public Class Form_LCR
                 ' other case is judged by the first.
                 If para(i) = PARAMETER.DC And meas_mode = AC_DC.ACDC Then  'DCRの時
 
-                    measure_array(i) = ConverMeasureValue(strVal(1), strVal(itemnum))
+                    measure_array(i) = ConvertMeasureValue(strVal(1), strVal(itemnum))
 
                     'DCRの測定状態が正常な値のとき
                     If (strVal(1) = NO_ERR) Or (strVal(1) = REFERR) Or (strVal(1) = DSPOUT) Or (strVal(1) = LEVERR) Or (strVal(1) = HIZERR) Then
@@ -159,7 +159,7 @@ Public Class Form_LCR
 
                 Else                                '通常の時
 
-                    measure_array(i) = ConverMeasureValue(strVal(0), strVal(itemnum))
+                    measure_array(i) = ConvertMeasureValue(strVal(0), strVal(itemnum))
                     '測定状態が正常な値のとき
                     If (strVal(0) = NO_ERR) Or (strVal(0) = REFERR) Or (strVal(0) = DSPOUT) Or (strVal(0) = LEVERR) Or (strVal(0) = HIZERR) Then
                         measure_array(i) += unitStr(para(i))

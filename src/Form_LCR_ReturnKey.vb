@@ -177,19 +177,17 @@ Public Class Form_LCR_ReturnKey
     '------------------------------------------------------------------------
     Private Sub TrgMeas()
 
-        ' This local hides the OutputData used elsewhere in the class, so the write below calls
-        ' OutputStreamLine without that qualifier.
-        Dim OutputData As String
+        Dim OutputLine As String
         Dim GetValue As String
         Dim SystemDate As String
         SystemDate = ""
         GetValue = ""
 
-        OutputData = ""
+        OutputLine = ""
         ' Gives the date and time as two fields to match the DATE,TIME header columns. The
         ' trailing comma lets the reading be appended directly.
         SystemDate = Date.Now.ToString("yyyy-MM-dd,HH:mm:ss,")
-        OutputData = SystemDate
+        OutputLine = SystemDate
 
         'Externalにチェックあれば
         If LCR_Rbtn_ext.Checked = True Then
@@ -204,7 +202,7 @@ Public Class Form_LCR_ReturnKey
 
         ' The reply's fields must line up with the status and parameter columns that SaveData
         ' wrote in the header.
-        OutputData += GetValue
+        OutputLine += GetValue
 
         If Cbx_LCR_moni.Checked = True Then
 
@@ -213,12 +211,12 @@ Public Class Form_LCR_ReturnKey
 
             ' GetValue now holds the monitor reply, which fills the four monitor columns added to
             ' the header.
-            OutputData = OutputData & "," & GetValue
+            OutputLine = OutputLine & "," & GetValue
 
         End If
 
         'File出力
-        OutputStreamLine(OutputData)
+        OutputStreamLine(OutputLine)
 
     End Sub
 #End Region

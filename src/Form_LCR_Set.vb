@@ -34,7 +34,7 @@ Public Class Form_LCR_Set
         Cbx_LCR_DCAdj_dc.DataSource = New String() {"OFF", "ON"}
 
         'データ初期化
-        IniteData()
+        InitData()
 
 
     End Sub
@@ -115,7 +115,7 @@ Public Class Form_LCR_Set
     '-----------------------------------------------
     '通信設定フォーム　'データ初期化'
     '-----------------------------------------------
-    Private Sub IniteData()
+    Private Sub InitData()
         ' This runs after every DataSource is bound, because binding selects the first item and
         ' the change handlers overwrite the level, limit and unit texts. InitLevel comes before
         ' InitLimit, and both fill the limit box from Variable.level.

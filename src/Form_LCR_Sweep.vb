@@ -83,7 +83,7 @@ Public Class Form_LCR_Sweep
             End If
         Next i
         Array.Clear(point, 0, point.Length)
-        point = CType(arrayList.ToArray(GetType(String)), String())
+        point = arrayList.ToArray(GetType(String))
         ' A list with only blank lines leaves no points, so the caller shows PointErr and opens no
         ' file.
         If point.Count > 0 Then
@@ -153,13 +153,11 @@ Public Class Form_LCR_Sweep
     End Sub
 
     Private Sub TrgMeas()
-        Dim str As String
         Dim measstr As String = ""
         Dim i As Integer
-        Dim money As String = ""
+        Dim data_outputbuf As String = ""
 
         i = 0
-        str = ""
         ' The level mode is set once per repeat before the points, and never in frequency mode.
         If Rbtn_LCR_V.Checked = True Then
             Call SetLevel(_LEVEL.V)
@@ -180,16 +178,16 @@ Public Class Form_LCR_Sweep
             End If
             ' Each row is the point value, the :MEAS? reply, then the :MONI? reply if checked, so
             ' the header built in SaveData must keep this order.
-            money = point(i) & ","
+            data_outputbuf = point(i) & ","
             Call WriteData("*TRG;")
             Call WriteReadData(":MEAS?", measstr, TimeoutForever)
-            money = money & measstr
+            data_outputbuf = data_outputbuf & measstr
             If Cbx_LCR_moni.Checked = True Then
                 Call WriteReadData(":MONI?", measstr, TimeoutDefault)
-                money = money & "," & measstr
+                data_outputbuf = data_outputbuf & "," & measstr
             End If
             Pgb_LCR_meas.Value += 1
-            Call OutputData.OutputStreamLine(money)
+            Call OutputData.OutputStreamLine(data_outputbuf)
             ' Lets the stop button's click run during the sweep; the flag is checked after each
             ' point and before each repeat.
             Application.DoEvents()

@@ -27,7 +27,7 @@ Public Class Form_LCR_SweepPoint
         Dim dStart As Double
         Dim dStop As Double
         Dim dPoint As Double
-        Dim dStatrt2 As Double
+        Dim dStart2 As Double
         Dim dStop2 As Double
         Dim dStep As Double
         Dim sSweep As String
@@ -90,15 +90,15 @@ Public Class Form_LCR_SweepPoint
                 Next
             Case 0
                 ' Log Sweep
-                dStatrt2 = Math.Log(dStart)
+                dStart2 = Math.Log(dStart)
                 dStop2 = Math.Log(dStop)
                 ' Equal steps in the log domain give a geometric series: 10 to 1000 with 3 points
                 ' yields 10, 100, 1000. Math.Log needs a positive start, which every accepted
                 ' range guarantees.
-                dStep = (dStop2 - dStatrt2) / (dPoint - 1)
+                dStep = (dStop2 - dStart2) / (dPoint - 1)
                 For i = 0 To (dPoint - 1)
-                    sSweep = SetValueStep(Math.Exp(dStatrt2 + dStep * i))
-                    Form_LCR_Sweep.Tbx_LCR_sweeppoint_list.Text = Form_LCR_Sweep.Tbx_LCR_sweeppoint_list.Text & Convert.ToString(sSweep) & vbCrLf
+                    sSweep = SetValueStep(Math.Exp(dStart2 + dStep * i))
+                    Form_LCR_Sweep.Tbx_LCR_sweeppoint_list.Text = Form_LCR_Sweep.Tbx_LCR_sweeppoint_list.Text & sSweep & vbCrLf
                 Next
         End Select
         Me.Close()

@@ -203,12 +203,12 @@ Public Class Form_Main
         Dim bResult As Boolean = False
         Dim Idx As Integer = -1
         Dim retdata As String
-        Dim wk As Stopwatch = New Stopwatch
+        Dim watch As Stopwatch = New Stopwatch
         ' Receiving starts only after a successful send; otherwise rcvdata is left untouched.
         bResult = SendData(snddata)
         If bResult Then
             rcvdata = ""
-            wk.Start()
+            watch.Start()
             Do
                 retdata = ""
                 bResult = ReceiveData(retdata)
@@ -227,7 +227,7 @@ Public Class Form_Main
                 ' TimeoutForever means wait with no limit; any other value ends with a
                 ' message and False once that many ms pass.
                 If timeout <> TimeoutForever Then
-                    If wk.ElapsedMilliseconds >= timeout Then
+                    If watch.ElapsedMilliseconds >= timeout Then
                         MsgBox(My.Resources.Timeout)
                         bResult = False
                         Exit Do
@@ -237,7 +237,7 @@ Public Class Form_Main
                 ' during the wait.
                 Application.DoEvents()
             Loop
-            wk.Stop()
+            watch.Stop()
         End If
 
         Return bResult
@@ -262,7 +262,7 @@ Public Class Form_Main
         portno = Cbx_RS_port.Text.Substring(idx_st + 1, idx_ed - idx_st - 1)
         speed = Cbx_RS_speed.Text
 
-        bResult = SerialPort.SerialPor_Open(portno, speed)
+        bResult = SerialPort.SerialPort_Open(portno, speed)
         Return bResult
     End Function
 
@@ -343,7 +343,7 @@ Public Class Form_Main
         portno = Cbx_USB_port.Text.Substring(idx_st + 1, idx_ed - idx_st - 1)
         ' USB always opens at 9600, and no speed box is used for it.
         speed = 9600
-        bResult = SerialPort.SerialPor_Open(portno, speed)
+        bResult = SerialPort.SerialPort_Open(portno, speed)
         Return bResult
     End Function
 

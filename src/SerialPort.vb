@@ -7,7 +7,7 @@ Module SerialPort
     '''<param name = "portno">ポート名(COM3など)</param>
     '''<param name = "speed">通信速度</param>
     ''----------------------------------------------------------------------------------------
-    Public Function SerialPor_Open(portno As String, speed As String) As Boolean
+    Public Function SerialPort_Open(portno As String, speed As String) As Boolean
 
         Dim result As Boolean = False
         Dim baudrate As Integer

@@ -293,7 +293,7 @@ Module Variable
     ''' strings, including the leading space in the sign position, so a trimmed value would fall
     ''' through to ConvertExp.
     ''' </summary>
-    Public Function ConverMeasureValue(ByVal status As String, ByVal value As String) As String
+    Public Function ConvertMeasureValue(ByVal status As String, ByVal value As String) As String
         Select Case status
             Case NO_ERR
                 value = ConvertExp(value)
@@ -351,7 +351,7 @@ Module Variable
     '測定エラーのはっと判定用　戻り値(false)
     Public Function CheckMeasError(ByVal value As String) As Boolean
         ' Returns True for a usable reading and False when it equals a sentinel. The String is
-        ' converted to Double for each comparison, so " 8888888E+28" from ConverMeasureValue
+        ' converted to Double for each comparison, so " 8888888E+28" from ConvertMeasureValue
         ' equals 8.888888E+34 here.
         Dim check As Boolean = False
         If (value = 888.8888 Or value = 8.888888 Or value = 88888.88 Or value = 8.888888E+34 _

@@ -16,7 +16,6 @@ Module Variable_lib
         ' Returns True only when the user confirms and the *RST check passes; a declined prompt
         ' returns False.
         Dim ret As Boolean = False
-        Dim a As String = False
         ' No is the default button, so pressing Enter on the prompt leaves the instrument alone.
         Dim ans As DialogResult = MessageBox.Show(My.Resources.Reset_Question, My.Resources.Reset_Reset, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
 
@@ -31,14 +30,13 @@ Module Variable_lib
                 InitBasicSetup()
                 InitDcrSetup()
                 InitSweep()
-                a = True
+                ret = True
             Else
                 MsgBox(My.Resources.Reset_NG)
             End If
         ElseIf (ans = Windows.Forms.DialogResult.No) Then
         End If
 
-        ret = a
         Return ret
     End Function
 
