@@ -111,11 +111,11 @@ Public Class Form_Analyzer_Set
         Lbl_ANA_LEVEL_unit.Text = Variable.levelunitStr(Variable.level)
 
         Select Case Variable.level
-            Case 0
+            Case _LEVEL.V
                 Tbx_ANA_LEVEL.Text = Variable.level_v
-            Case 1
+            Case _LEVEL.CV
                 Tbx_ANA_LEVEL.Text = Variable.level_cv
-            Case 2
+            Case _LEVEL.CC
                 Tbx_ANA_LEVEL.Text = Variable.level_cc
         End Select
     End Sub
@@ -124,9 +124,9 @@ Public Class Form_Analyzer_Set
         Cbx_ANA_RANGE_auto.SelectedIndex = Variable.range_auto
         Cbx_ANA_RANGE.SelectedIndex = Variable.range
         Select Case Variable.range_auto
-            Case 0
+            Case _RANGE.HOLD
                 Cbx_ANA_RANGE.Enabled = True
-            Case 1
+            Case _RANGE.AUTO
                 Cbx_ANA_RANGE.Enabled = False
         End Select
     End Sub
@@ -190,8 +190,8 @@ Public Class Form_Analyzer_Set
 
         Variable_lib.SetRangeAuto(Cbx_ANA_RANGE_auto.SelectedIndex)
         ' This tests the stored Variable.range_auto rather than the combo, so the manual range is
-        ' sent only when the stored mode is 0 after SetRangeAuto.
-        If Variable.range_auto = 0 Then
+        ' sent only when the stored mode is HOLD after SetRangeAuto.
+        If Variable.range_auto = _RANGE.HOLD Then
             Variable_lib.SetRange(Cbx_ANA_RANGE.SelectedIndex)
         End If
         Variable_lib.SetSpeed(Cbx_ANA_SPEED.SelectedIndex)
@@ -199,7 +199,7 @@ Public Class Form_Analyzer_Set
         Variable_lib.SetPointDelayTime(Tbx_ANA_DELAY.Text)
         Variable_lib.SetDcBias(Cbx_ANA_DCBIAS.SelectedIndex)
         ' As with the range, this reads the stored dc_bias after SetDcBias rather than the combo.
-        If Variable.dc_bias = 1 Then
+        If Variable.dc_bias = _ON Then
             Variable_lib.SetDcBiasLevel(Tbx_ANA_DCBIAS.Text)
         End If
         Me.Close()

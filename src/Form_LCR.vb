@@ -213,30 +213,30 @@ Public Class Form_LCR
 
         ' Any other level value leaves the box showing its previous text.
         Select Case level                           '選択されてる測定モードによってセット
-            Case 0
+            Case _LEVEL.V
                 '測定信号レベルセット
                 Tbx_LCR_LEVEL.Text = (Convert.ToString(level_v) + levelunitStr(level))
-            Case 1
+            Case _LEVEL.CV
                 '測定信号レベルセット
                 Tbx_LCR_LEVEL.Text = (Convert.ToString(level_cv) + levelunitStr(level))
-            Case 2
+            Case _LEVEL.CC
                 '測定信号レベルセット
                 Tbx_LCR_LEVEL.Text = (Convert.ToString(level_cc) + levelunitStr(level))
         End Select
 
         'リミット
         Select Case limit
-            ' Limit 0 shows only the on/off text. Limit 1 shows a value chosen by the signal mode:
-            ' the current limit for modes 0 and 1, the voltage limit for mode 2.
-            Case 0
+            ' Limit OFF shows only the on/off text. Limit ON shows a value chosen by the signal
+            ' mode: the current limit for modes V and CV, the voltage limit for mode CC.
+            Case _OFF
                 Tbx_LCR_LIMIT.Text = onoffStr(limit)
-            Case 1
+            Case _ON
                 Select Case level
-                    Case 0
+                    Case _LEVEL.V
                         Tbx_LCR_LIMIT.Text = (Convert.ToString(limit_i) + limitunitStr(level))
-                    Case 1
+                    Case _LEVEL.CV
                         Tbx_LCR_LIMIT.Text = (Convert.ToString(limit_i) + limitunitStr(level))
-                    Case 2
+                    Case _LEVEL.CC
                         Tbx_LCR_LIMIT.Text = (Convert.ToString(limit_v) + limitunitStr(level))
                 End Select
         End Select
@@ -245,9 +245,9 @@ Public Class Form_LCR
         Select Case range_auto
             ' In auto range only the auto text is shown. In fixed range the selected range is
             ' appended.
-            Case 1
+            Case _RANGE.AUTO
                 Tbx_LCR_RANGE.Text = (range_autoStr(range_auto))
-            Case 0
+            Case _RANGE.HOLD
                 Tbx_LCR_RANGE.Text = (range_autoStr(range_auto) + " " + rangeStr(range))
         End Select
         '低インピオン
@@ -263,9 +263,9 @@ Public Class Form_LCR
         Tbx_LCR_DELAY.Text = (Convert.ToString(trig_delay_time) + "s")
         'DCバイアス
         Select Case dc_bias
-            Case 0
+            Case _OFF
                 Tbx_LCR_DCBIAS.Text = (onoffStr(dc_bias))
-            Case 1
+            Case _ON
                 Tbx_LCR_DCBIAS.Text = (Convert.ToString(dc_bias_level) + "V")
         End Select
     End Sub
@@ -274,27 +274,27 @@ Public Class Form_LCR
         Lbl_LCR_DC_LEVEL.Text = levelStr(level_dc)          'モードを表示
         ' Same layout as the AC display, but it reads the _dc copies of each setting.
         Select Case level_dc                           '選択されてる測定モードによってセット
-            Case 0
+            Case _LEVEL.V
                 '測定信号レベルセット
                 Tbx_LCR_DC_LEVEL.Text = (Convert.ToString(level_v_dc) + levelunitStr(level_dc))
-            Case 1
+            Case _LEVEL.CV
                 '測定信号レベルセット
                 Tbx_LCR_DC_LEVEL.Text = (Convert.ToString(level_cv_dc) + levelunitStr(level_dc))
-            Case 2
+            Case _LEVEL.CC
                 '測定信号レベルセット
                 Tbx_LCR_DC_LEVEL.Text = (Convert.ToString(level_cc_dc) + levelunitStr(level_dc))
         End Select
         'リミット
         Select Case limit_dc
-            Case 0
+            Case _OFF
                 Tbx_LCR_DC_LIMIT.Text = onoffStr(limit_dc)
-            Case 1
+            Case _ON
                 Select Case level_dc
-                    Case 0
+                    Case _LEVEL.V
                         Tbx_LCR_DC_LIMIT.Text = (Convert.ToString(limit_i_dc) + limitunitStr(level_dc))
-                    Case 1
+                    Case _LEVEL.CV
                         Tbx_LCR_DC_LIMIT.Text = (Convert.ToString(limit_i_dc) + limitunitStr(level_dc))
-                    Case 2
+                    Case _LEVEL.CC
                         Tbx_LCR_DC_LIMIT.Text = (Convert.ToString(limit_v_dc) + limitunitStr(level_dc))
                 End Select
         End Select
@@ -302,9 +302,9 @@ Public Class Form_LCR
 
         'レンジ設定値更新
         Select Case range_auto_dc
-            Case 1
+            Case _RANGE.AUTO
                 Tbx_LCR_DC_RANGE.Text = (range_autoStr(range_auto_dc))
-            Case 0
+            Case _RANGE.HOLD
                 Tbx_LCR_DC_RANGE.Text = (range_autoStr(range_auto_dc) + " " + rangeStr(range_dc))
         End Select
         '低インピオン

@@ -60,9 +60,9 @@ Public Class Form_LCR_Set
 
         ret = Variable_lib.SetRangeAuto(Cbx_LCR_RANGE_auto.SelectedIndex)
         ' Variable.range_auto is read after SetRangeAuto has run, so the test sees whatever that
-        ' call left there. The manual range is stored only when it is 0; moving SetRange above
+        ' call left there. The manual range is stored only when it is HOLD; moving SetRange above
         ' SetRangeAuto would test the previous setting.
-        If Variable.range_auto = 0 Then
+        If Variable.range_auto = _RANGE.HOLD Then
             ret = Variable_lib.SetRange(Cbx_LCR_RANGE.SelectedIndex)
         End If
 
@@ -75,8 +75,8 @@ Public Class Form_LCR_Set
 
         ret = Variable_lib.SetDcBias(Cbx_LCR_DCBIAS.SelectedIndex)
         ' Same order rule for the DC bias: the level text is stored only when Variable.dc_bias is
-        ' 1 after SetDcBias, so a level typed while the bias is OFF is dropped.
-        If Variable.dc_bias = 1 Then
+        ' ON after SetDcBias, so a level typed while the bias is OFF is dropped.
+        If Variable.dc_bias = _ON Then
             ret = Variable_lib.SetDcBiasLevel(Tbx_LCR_DCBIAS.Text)
         End If
 
@@ -90,7 +90,7 @@ Public Class Form_LCR_Set
         ret = Variable_lib.SetLimitVal_dc(Tbx_LCR_LIMIT_dc.Text)
 
         ret = Variable_lib.SetRangeAuto_dc(Cbx_LCR_RANGE_auto_dc.SelectedIndex)
-        If Variable.range_auto_dc = 0 Then
+        If Variable.range_auto_dc = _RANGE.HOLD Then
             ret = Variable_lib.SetRange_dc(Cbx_LCR_RANGE_dc.SelectedIndex)
         End If
 
@@ -158,14 +158,14 @@ Public Class Form_LCR_Set
         '単位定数 level_constant
         Lbl_LCR_LEVEL_unit.Text = Variable.levelunitStr(Variable.level)
 
-        ' Level modes 0, 1 and 2 show level_v, level_cv and level_cc. Any other value leaves the
+        ' Level modes V, CV and CC show level_v, level_cv and level_cc. Any other value leaves the
         ' text box as it was.
         Select Case Variable.level
-            Case 0
+            Case _LEVEL.V
                 Tbx_LCR_LEVEL.Text = Variable.level_v
-            Case 1
+            Case _LEVEL.CV
                 Tbx_LCR_LEVEL.Text = Variable.level_cv
-            Case 2
+            Case _LEVEL.CC
                 Tbx_LCR_LEVEL.Text = Variable.level_cc
             Case Else
         End Select
@@ -178,11 +178,11 @@ Public Class Form_LCR_Set
         Lbl_LCR_LEVEL_unit_dc.Text = Variable.levelunitStr(Variable.level_dc)
 
         Select Case Variable.level_dc
-            Case 0
+            Case _LEVEL.V
                 Tbx_LCR_LEVEL_dc.Text = Variable.level_v_dc
-            Case 1
+            Case _LEVEL.CV
                 Tbx_LCR_LEVEL_dc.Text = Variable.level_cv_dc
-            Case 2
+            Case _LEVEL.CC
                 Tbx_LCR_LEVEL_dc.Text = Variable.level_cc_dc
             Case Else
         End Select
@@ -243,11 +243,11 @@ Public Class Form_LCR_Set
     Private Sub InitLimit()
         Cbx_LCR_LIMIT.SelectedIndex = Variable.limit
         Select Case Variable.level
-            Case 0
+            Case _LEVEL.V
                 Tbx_LCR_LIMIT.Text = Variable.limit_i
-            Case 1
+            Case _LEVEL.CV
                 Tbx_LCR_LIMIT.Text = Variable.limit_i
-            Case 2
+            Case _LEVEL.CC
                 Tbx_LCR_LIMIT.Text = Variable.limit_v
             Case Else
         End Select
@@ -256,11 +256,11 @@ Public Class Form_LCR_Set
     Private Sub InitLimit_dc()
         Cbx_LCR_LIMIT_dc.SelectedIndex = Variable.limit_dc
         Select Case Variable.level_dc
-            Case 0
+            Case _LEVEL.V
                 Tbx_LCR_LIMIT_dc.Text = Variable.limit_i_dc
-            Case 1
+            Case _LEVEL.CV
                 Tbx_LCR_LIMIT_dc.Text = Variable.limit_i_dc
-            Case 2
+            Case _LEVEL.CC
                 Tbx_LCR_LIMIT_dc.Text = Variable.limit_v_dc
             Case Else
         End Select
@@ -279,9 +279,9 @@ Public Class Form_LCR_Set
         ' The stored manual range is still selected while auto is on. Only the Enabled state
         ' changes, so switching auto off shows the last manual range.
         Select Case Variable.range_auto
-            Case 0
+            Case _RANGE.HOLD
                 Cbx_LCR_RANGE.Enabled = True
-            Case 1
+            Case _RANGE.AUTO
                 Cbx_LCR_RANGE.Enabled = False
             Case Else
         End Select
@@ -294,9 +294,9 @@ Public Class Form_LCR_Set
         '手動時のみ、自動にて遷移した値からレンジを取得
         Cbx_LCR_RANGE_dc.SelectedIndex = Variable.range_dc
         Select Case Variable.range_auto_dc
-            Case 0
+            Case _RANGE.HOLD
                 Cbx_LCR_RANGE_dc.Enabled = True
-            Case 1
+            Case _RANGE.AUTO
                 Cbx_LCR_RANGE_dc.Enabled = False
             Case Else
         End Select

@@ -533,8 +533,8 @@ Module Variable_lib
     'SetLevelVal
     Public Function SetLevelVal(ByVal val As String) As Boolean
 
-        ' The command and the cached field depend on Variable.level: 0 uses :LEV:VOLT and level_v,
-        ' 1 uses :LEV:CVOLT and level_cv, 2 uses :LEV:CCURR and level_cc. Any other level sends
+        ' The command and the cached field depend on Variable.level: V uses :LEV:VOLT and level_v,
+        ' CV uses :LEV:CVOLT and level_cv, CC uses :LEV:CCURR and level_cc. Any other level sends
         ' nothing and returns False.
         Dim ret As String = False
         Dim cmd As String
@@ -543,7 +543,7 @@ Module Variable_lib
         ' Command
         '-----------------
         Select Case Variable.level
-            Case 0
+            Case _LEVEL.V
                 If Convert.ToString(Variable.level_v) <> val Then
                     cmd = ":LEV:VOLT " & val
                     InterfaceLib.WriteData(cmd)
@@ -558,7 +558,7 @@ Module Variable_lib
                         MsgBox(My.Resources.ErrSetacv)
                     End If
                 End If
-            Case 1
+            Case _LEVEL.CV
                 If Convert.ToString(Variable.level_cv) <> val Then
                     cmd = ":LEV:CVOLT " & val
                     InterfaceLib.WriteData(cmd)
@@ -573,7 +573,7 @@ Module Variable_lib
                         MsgBox(My.Resources.ErrSetaccv)
                     End If
                 End If
-            Case 2
+            Case _LEVEL.CC
                 If Convert.ToString(Variable.level_cc) <> val Then
                     cmd = ":LEV:CCURR " & val
                     InterfaceLib.WriteData(cmd)
@@ -661,7 +661,7 @@ Module Variable_lib
         ' Command
         '-----------------
         Select Case Variable.level_dc
-            Case 0
+            Case _LEVEL.V
                 If Convert.ToString(Variable.level_v_dc) <> val Then
                     cmd = ":DCR:LEV:VOLT " & val
                     InterfaceLib.WriteData(cmd)
@@ -676,7 +676,7 @@ Module Variable_lib
                         MsgBox(My.Resources.ErrSetdcv)
                     End If
                 End If
-            Case 1
+            Case _LEVEL.CV
                 If Convert.ToString(Variable.level_cv_dc) <> val Then
                     cmd = ":DCR:LEV:CVOLT " & val
                     InterfaceLib.WriteData(cmd)
@@ -691,7 +691,7 @@ Module Variable_lib
                         MsgBox(My.Resources.ErrSetdccv)
                     End If
                 End If
-            Case 2
+            Case _LEVEL.CC
                 If Convert.ToString(Variable.level_cc_dc) <> val Then
                     cmd = ":DCR:LEV:CCURR " & val
                     InterfaceLib.WriteData(cmd)
@@ -899,8 +899,8 @@ Module Variable_lib
     'SetLimitVal
     Public Function SetLimitVal(ByVal val As String) As Boolean
 
-        ' Chosen by Variable.level: modes 0 and 1 set the current limit (:LIM:CURR, compared with
-        ' limit_i), mode 2 the voltage limit (:LIM:VOLT, compared with limit_v). Any other level
+        ' Chosen by Variable.level: modes V and CV set the current limit (:LIM:CURR, compared with
+        ' limit_i), mode CC the voltage limit (:LIM:VOLT, compared with limit_v). Any other level
         ' sends nothing and returns False.
         Dim ret As String = False
         Dim cmd As String
@@ -909,7 +909,7 @@ Module Variable_lib
         ' Command
         '-----------------
         Select Case Variable.level
-            Case 0
+            Case _LEVEL.V
                 If Convert.ToString(Variable.limit_i) <> val Then
                     cmd = ":LIM:CURR " & val
                     InterfaceLib.WriteData(cmd)
@@ -924,7 +924,7 @@ Module Variable_lib
                         MsgBox(My.Resources.ErrSetaclimitcc)
                     End If
                 End If
-            Case 1
+            Case _LEVEL.CV
                 If Convert.ToString(Variable.limit_i) <> val Then
                     cmd = ":LIM:CURR " & val
                     InterfaceLib.WriteData(cmd)
@@ -939,7 +939,7 @@ Module Variable_lib
                         MsgBox(My.Resources.ErrSetaclimitcc)
                     End If
                 End If
-            Case 2
+            Case _LEVEL.CC
                 If Convert.ToString(Variable.limit_v) <> val Then
                     cmd = ":LIM:VOLT " & val
                     InterfaceLib.WriteData(cmd)
@@ -1021,8 +1021,8 @@ Module Variable_lib
     'SetLimitVal_dc
     Public Function SetLimitVal_dc(ByVal val As String) As Boolean
 
-        ' Same choice as SetLimitVal, keyed on Variable.level_dc: modes 0 and 1 set :DCR:LIM:CURR,
-        ' mode 2 :DCR:LIM:VOLT.
+        ' Same choice as SetLimitVal, keyed on Variable.level_dc: modes V and CV set :DCR:LIM:CURR,
+        ' mode CC :DCR:LIM:VOLT.
         Dim ret As String = False
         Dim cmd As String
 
@@ -1030,7 +1030,7 @@ Module Variable_lib
         ' Command
         '-----------------
         Select Case Variable.level_dc
-            Case 0
+            Case _LEVEL.V
                 If Convert.ToString(Variable.limit_i_dc) <> val Then
                     cmd = ":DCR:LIM:CURR " & val
                     InterfaceLib.WriteData(cmd)
@@ -1046,7 +1046,7 @@ Module Variable_lib
                     End If
                 End If
 
-            Case 1
+            Case _LEVEL.CV
 
                 If Convert.ToString(Variable.limit_i_dc) <> val Then
                     cmd = ":DCR:LIM:CURR " & val
@@ -1062,7 +1062,7 @@ Module Variable_lib
                         MsgBox(My.Resources.ErrSetdclimitcc)
                     End If
                 End If
-            Case 2
+            Case _LEVEL.CC
                 If Convert.ToString(Variable.limit_v_dc) <> val Then
                     cmd = ":DCR:LIM:VOLT " & val
                     InterfaceLib.WriteData(cmd)
