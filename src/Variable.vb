@@ -185,7 +185,7 @@ Module Variable
     Public rangeStr() As String = {"100mΩ", "1Ω", "10Ω", "300Ω", "1kΩ", "3kΩ", "10kΩ", "30kΩ", "100kΩ", "1MΩ", "10MΩ", "100MΩ"}
     Public rangeStr_dc() As String = {"100mΩ", "1Ω", "10Ω", "300Ω", "1kΩ", "3kΩ", "10kΩ", "30kΩ", "100kΩ", "1MΩ", "10MΩ", "100MΩ"}
     'コマンド置き換え用
-    Public rangecmd() As Integer = {"1", "2", "3", "4", "5", "6", "7", "8", "9", "10", "11", HCTERR}
+    Public rangecmd() As Integer = {"1", "2", "3", "4", "5", "6", "7", "8", "9", "10", "11", "12"}
     Public range_autoStr() As String = {"HOLD", "AUTO"}
     Public range_autoStr_dc() As String = {"HOLD", "AUTO"}
 
